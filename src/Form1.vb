@@ -250,6 +250,8 @@ Public Class Form1
             TextBox2.Text = OpenFileDialog2.FileName.Substring(i1, OpenFileDialog2.FileName.Length - i1)
             'With process we open the file
             proc = System.Diagnostics.Process.Start(OpenFileDialog2.FileName)
+            ' Under Mono the new process bears this program's name until it has loaded its own.
+            System.Threading.Thread.Sleep(500)
             ' Replaces the path with the process name, because fileclose matches running processes
             ' by ProcessName against this field.
             OpenFileDialog2.FileName = proc.ProcessName
