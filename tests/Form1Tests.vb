@@ -50,10 +50,6 @@ Public Class Form1Tests
         Loop
     End Sub
 
-    Private Sub Wait(seconds As Double)
-        Pump(Function() False, seconds)
-    End Sub
-
     'Presses the next answer's button on the open message box or dialog.
     Private Sub Answer(sender As Object, e As EventArgs) Handles answerer.Tick
         If answers.Count = 0 Then Exit Sub
@@ -89,11 +85,16 @@ Public Class Form1Tests
         ClickPicture(40, 60)
     End Sub
 
+    'Camera Start and an area, then waits for the first frame.
+    Private Sub StartCamera()
+        form.btnStart.PerformClick()
+        Mark()
+        Pump(Function() form.ImgCapture.Image IsNot Nothing)
+    End Sub
+
     'Camera Start, an area, Start detect, then waits for a motion.
     Private Sub Detect()
-        form.btnStart.PerformClick()
-        Pump(Function() form.ImgCapture.Image IsNot Nothing)
-        Mark()
+        StartCamera()
         answers.Enqueue("OK")
         form.btnSave.PerformClick()
         Pump(Function() form.motion > 0)
@@ -111,9 +112,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub CameraStartShowsEachFrameGreyedInsideTheArea()
         Open(Frame(Color.Red), Frame(Color.Yellow))
-        form.btnStart.PerformClick()
-        Mark()
-        Pump(Function() form.ImgCapture.Image IsNot Nothing)
+        StartCamera()
         Dim picture As Bitmap = form.ImgCapture.Image
         Assert.Equal(Color.FromArgb(85, 85, 85), picture.GetPixel(25, 40))
         Assert.Equal(Color.FromArgb(255, 0, 0), picture.GetPixel(100, 100))
@@ -124,11 +123,9 @@ Public Class Form1Tests
     <Fact>
     Public Sub CameraStopStopsAndClears()
         Open(Frame(Color.Black), Frame(Color.White))
-        form.btnStart.PerformClick()
-        Mark()
-        Pump(Function() form.ImgCapture.Image IsNot Nothing)
+        StartCamera()
         form.btnStop.PerformClick()
-        Wait(1.5)
+        Pump(Function() False, 1.5)
         Assert.False(form.Timer1.Enabled OrElse form.Timer2.Enabled)
         Assert.Null(form.ImgVideo.Image)
         Assert.Null(form.ImgCapture.Image)
