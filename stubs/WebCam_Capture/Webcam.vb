@@ -23,11 +23,11 @@ Public Class Webcam
     End Sub
 
     Private Sub ShowFrame() Handles clock.Tick
-        If Not Directory.Exists(folder) OrElse Directory.GetFiles(folder).Length = 0 Then
+        Dim files As String() = If(Directory.Exists(folder), Directory.GetFiles(folder), New String() {})
+        If files.Length = 0 Then
             picture.Image = Nothing
             Exit Sub
         End If
-        Dim files As String() = Directory.GetFiles(folder)
         Array.Sort(files)
         Using source As New Bitmap(files(frame Mod files.Length))
             picture.Image = New Bitmap(source)
