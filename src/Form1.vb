@@ -45,9 +45,8 @@ Public Class Form1
                 End If
             Next
         Next
-        ' The area counts as changed only when not a single pixel in the rectangle is identical
-        ' between the two frames.
-        If encounter = 0 Then
+        ' The area counts as changed when any pixel in the rectangle differs between the two frames.
+        If encounter < pixel Then
             c = False
         End If
         If c = True Then
@@ -171,6 +170,8 @@ Public Class Form1
             'Save the second pint location
             x2 = pos.X
             y2 = pos.Y
+            If x2 < x1 Then x2 = x1 : x1 = pos.X
+            If y2 < y1 Then y2 = y1 : y1 = pos.Y
             pan.Width = x2 - x1
             pan.Height = y2 - y1
             pan.Enabled = False
@@ -179,6 +180,8 @@ Public Class Form1
             s = 0
             'Show the panel
             ImgCapture.Controls.Add(pan)
+            ' The reference frame was greyed for the old area; Timer2 makes a new one.
+            ImgCapture2.Image = Nothing
             tf = True
             Beep()
         End If

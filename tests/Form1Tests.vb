@@ -123,13 +123,18 @@ Public Class Form1Tests
     <Fact>
     Public Sub CameraStopStopsAndClears()
         Open(Frame(Color.Black), Frame(Color.White))
-        StartCamera()
+        Detect()
         form.btnStop.PerformClick()
+        Dim motions As Long = form.motion
         Pump(Function() False, 1.5)
         Assert.False(form.Timer1.Enabled OrElse form.Timer2.Enabled)
         Assert.Null(form.ImgVideo.Image)
         Assert.Null(form.ImgCapture.Image)
         Assert.Empty(form.ImgCapture.Controls)
+        'Started again, a new area is not compared with the old reference frame.
+        StartCamera()
+        Pump(Function() False, 1.5)
+        Assert.Equal(motions, form.motion)
     End Sub
 
     <Fact>
@@ -168,17 +173,22 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub AChangedAreaTurnsThePanelRedAndCountsAMotion()
-        Open(Frame(Color.Black), Frame(Color.White))
+        Dim changed As Bitmap = Frame(Color.Black)
+        changed.SetPixel(25, 40, Color.White)
+        Open(Frame(Color.Black), changed)
         Detect()
         Assert.True(form.motion > 0)
         Assert.Equal(Color.Red, form.ImgCapture.Controls(0).BackColor)
     End Sub
 
     <Fact>
-    Public Sub AnAreaWithOnePixelTheSameIsNoMotion()
-        Dim changed As Bitmap = Frame(Color.White)
-        changed.SetPixel(25, 40, Color.Black)
+    Public Sub AnAreaMarkedBackwardsAndUnchangedIsNoMotion()
+        Dim changed As Bitmap = Frame(Color.Black)
+        changed.SetPixel(100, 100, Color.White)
         Open(Frame(Color.Black), changed)
+        ClickPicture(40, 60)
+        ClickPicture(10, 20)
+        Assert.Equal(New Rectangle(10, 20, 30, 40), form.ImgCapture.Controls(0).Bounds)
         Detect()
         Assert.Equal(0, form.motion)
         Assert.Equal(Color.Blue, form.ImgCapture.Controls(0).BackColor)
