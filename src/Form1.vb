@@ -23,6 +23,7 @@ Public Class Form1
             If processes(i).ProcessName = OpenFileDialog2.FileName Then
                 processes(i).Kill()
             End If
+            processes(i).Dispose()
 
         Next
     End Sub
@@ -55,7 +56,7 @@ Public Class Form1
             pan.BackColor = Color.Red
             If OpenFileDialog1.FileName <> "" Then
                 'With process we open the file
-                Process.Start(OpenFileDialog1.FileName)
+                Process.Start(OpenFileDialog1.FileName)?.Dispose()
             End If
             If OpenFileDialog2.FileName <> "" Then
                 fileclose()
@@ -69,6 +70,8 @@ Public Class Form1
                 elso.Save(FolderBrowserDialog1.SelectedPath & "/Image" & Str(icount) & ".JPG", System.Drawing.Imaging.ImageFormat.Jpeg)
             End If
         End If
+        elso.Dispose()
+        masodik.Dispose()
     End Sub
     'The function what converting black&white
     Private Function feketefeher(ByVal kep As Image) As Image
@@ -143,7 +146,9 @@ Public Class Form1
 
     Private Sub Timer1_Tick(sender As Object, e As System.EventArgs) Handles Timer1.Tick
         ' Must run before the comparison so ImgCapture holds the current frame.
+        Dim old As Image = ImgCapture.Image
         ImgCapture.Image = feketefeher(ImgVideo.Image)
+        old?.Dispose()
         If tf = True Then
             ' Until Timer2 has stored a reference frame, osszehasonlit returns at once.
             osszehasonlit()
@@ -151,7 +156,9 @@ Public Class Form1
     End Sub
 
     Private Sub Timer2_Tick(sender As Object, e As System.EventArgs) Handles Timer2.Tick
+        Dim old As Image = ImgCapture2.Image
         ImgCapture2.Image = feketefeher(ImgVideo.Image)
+        old?.Dispose()
     End Sub
 
     Private Sub ImgCapture_Click(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ImgCapture.Click
@@ -253,6 +260,8 @@ Public Class Form1
             TextBox2.Text = OpenFileDialog2.FileName.Substring(i1, OpenFileDialog2.FileName.Length - i1)
             'With process we open the file
             proc = System.Diagnostics.Process.Start(OpenFileDialog2.FileName)
+            ' No process when a program already running opens the file: its name can't be learnt.
+            If proc Is Nothing Then CloseFileToolStripMenuItem.Checked = False : Exit Sub
             ' Under Mono the new process bears this program's name until it has loaded its own.
             System.Threading.Thread.Sleep(500)
             ' Replaces the path with the process name, because fileclose matches running processes
