@@ -18,7 +18,7 @@ Public Class Form1
     Public Sub fileclose()
         Dim processes As Process() = System.Diagnostics.Process.GetProcesses()
         For i = 0 To processes.Length - 1
-            ' Only works once CloseFileToolStripMenuItem_ChectedChanged has overwritten FileName
+            ' Only works once CloseFileToolStripMenuItem_CheckedChanged has overwritten FileName
             ' with a process name; every process with that name is killed.
             If processes(i).ProcessName = OpenFileDialog2.FileName Then
                 processes(i).Kill()
@@ -194,7 +194,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub ImgCapture_DubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ImgCapture.DoubleClick
+    Private Sub ImgCapture_DoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ImgCapture.DoubleClick
         If MsgBox("Delete the points?", vbYesNo) = MsgBoxResult.Yes Then
             'Delete the two points
             x1 = 0
@@ -208,7 +208,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub OpenFileToolStripMenuItem_ChecktedChanged(sender As Object, e As System.EventArgs) Handles OpenFileToolStripMenuItem.CheckedChanged
+    Private Sub OpenFileToolStripMenuItem_CheckedChanged(sender As Object, e As System.EventArgs) Handles OpenFileToolStripMenuItem.CheckedChanged
         If OpenFileToolStripMenuItem.Checked Then
             'Show the dialog
             If OpenFileDialog1.ShowDialog = DialogResult.Cancel Then
@@ -236,7 +236,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub CloseFileToolStripMenuItem_ChectedChanged(sender As Object, e As System.EventArgs) Handles CloseFileToolStripMenuItem.CheckedChanged
+    Private Sub CloseFileToolStripMenuItem_CheckedChanged(sender As Object, e As System.EventArgs) Handles CloseFileToolStripMenuItem.CheckedChanged
         Dim proc As Process
         If CloseFileToolStripMenuItem.Checked Then
             If OpenFileDialog2.ShowDialog = DialogResult.Cancel Then
@@ -285,7 +285,7 @@ Public Class Form1
 
     Private Sub Button1_Click(sender As Object, e As System.EventArgs) Handles Button1.Click
         If OpenFileToolStripMenuItem.Checked Then
-            ' Toggling Checked raises OpenFileToolStripMenuItem_ChecktedChanged, which shows the
+            ' Toggling Checked raises OpenFileToolStripMenuItem_CheckedChanged, which shows the
             ' dialog.
             OpenFileToolStripMenuItem.Checked = False
         Else
