@@ -75,7 +75,6 @@ Public Class Form1
     End Sub
     'The function what converting black&white
     Private Function feketefeher(ByVal kep As Image) As Image
-        Dim ReturnImage As Image = Nothing
         ' Exit Function returns Nothing, so ImgCapture is cleared while there is no video frame.
         If kep Is Nothing Then
             Exit Function
@@ -84,7 +83,6 @@ Public Class Form1
         Dim i As Integer
         Dim j As Integer
         Dim RGB As Color
-        RGB = bmp.GetPixel(i, j)
         ' Only the marked rectangle is greyed; pixels outside it keep their colour.
         For i = x1 To x2
             For j = y1 To y2
@@ -98,8 +96,7 @@ Public Class Form1
                 bmp.SetPixel(i, j, Color.FromArgb(v, v, v))
             Next
         Next
-        ReturnImage = bmp
-        Return ReturnImage
+        Return bmp
     End Function
 
     Private Sub Form1_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
