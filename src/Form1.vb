@@ -238,12 +238,9 @@ Public Class Form1
         If CloseFileToolStripMenuItem.Checked Then
             If OpenFileDialog2.ShowDialog = DialogResult.Cancel Then
                 CloseFileToolStripMenuItem.Checked = False
-            Else
-
             End If
         Else
             OpenFileDialog2.FileName = ""
-
         End If
 
         If OpenFileDialog2.FileName <> "" Then
